@@ -1,0 +1,15 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Class StartTests
+    <Fact>
+    Public Sub J1_StartFillsSqlAndOpensMainWindowWithItsChildren()
+        Ui(Sub()
+               Dim f As Form1 = IndexViewer.My.MyProject.Forms.Form1
+               Assert.StartsWith("SELECT DISTINCT TABLE_NAME", SQL(1))
+               Assert.True(f.Visible)
+               Assert.Same(f, child.MdiParent)
+               Assert.Same(f, child2.MdiParent)
+           End Sub)
+    End Sub
+
+End Class

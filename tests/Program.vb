@@ -3,7 +3,7 @@ Imports System.Threading
 ''' <summary>The program, started once as Sub Main starts it, on a thread of its own; a test runs its steps there.</summary>
 Friend Module Program
     Private ReadOnly Started As New ManualResetEvent(False)
-    Private MainWindow As Form
+    Friend MainWindow As Form1
 
     Friend Sub Ui(ByVal steps As Action)
         SyncLock Started
@@ -22,7 +22,7 @@ Friend Module Program
 
     Private Sub Ready(ByVal sender As Object, ByVal e As EventArgs)
         RemoveHandler Application.Idle, AddressOf Ready
-        MainWindow = IndexViewer.My.MyProject.Forms.Form1
+        MainWindow = IndexViewer.My.MyProject.Forms.Form1 'the running instance: My.Forms is per thread
         Started.Set()
     End Sub
 End Module

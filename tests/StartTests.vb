@@ -4,7 +4,7 @@ Public Class StartTests
     <Fact>
     Public Sub J1_StartFillsSqlAndOpensMainWindowWithItsChildren()
         Ui(Sub()
-               Dim f As Form1 = IndexViewer.My.MyProject.Forms.Form1
+               Dim f As Form1 = IndexViewer.My.MyProject.Forms.Form1 'as the other forms reach it
                Assert.StartsWith("SELECT DISTINCT TABLE_NAME", SQL(1))
                Assert.True(f.Visible)
                Assert.Same(f, child.MdiParent)

@@ -206,11 +206,11 @@ Public Class Form1
             scValue = 25 * TableNo / tCount
             HScrollBar1.Value = scValue
         End While
-        tCount = TableNo
+        tCount = TableNo + 1
         indEnd(TableNo) = i - 1
         oleReader.Close()
         oleCmd.Dispose()
-        indexCount1 = i - 1
+        indexCount1 = i
         oleReader.Close()
         oleCmd.Dispose()
         SetData1()

@@ -4,6 +4,8 @@ Public Class Form2
 	Public Sub New()
 		MyBase.New()
 		Text = "全体図"
+		'SetData1 は半角1文字を 6.4 ドットとして箱の幅を決める
+		Font = New Font(FontFamily.GenericMonospace, 8)
 		BackColor = Color.White
 		AutoScroll = True
 		ClientSize = New Size(1000, 600)

@@ -14,6 +14,7 @@ Public Class Form2
 	Private Sub Form2_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
 		AutoScrollMinSize = New Size(WidthF2, HeiF2)
 		Invalidate()
+		If Visible Then ToFront(Me)
 	End Sub
 
 	Private Sub Form2_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint

@@ -13,11 +13,7 @@ Public Class Form3
 
 	Private Sub Form3_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
 		If Not Visible Then Exit Sub
-		'Mono は再表示した MDI 子画面を前面に出さないので、一度背面に回す
-		BeginInvoke(New MethodInvoker(Sub()
-			SendToBack()
-			BringToFront()
-		End Sub))
+		ToFront(Me)
 		Dim j, k, n As Integer
 		indColCount = 0
 		tNo = Form1.GetTabNo(SelectTableName, tCount, tabName)

@@ -31,6 +31,14 @@ Module Module1
     Public constName() As String
     Public colName() As String
 
+    'Mono は再表示した MDI 子画面を前面に出さないので、一度背面に回してから前面に出す
+    Sub ToFront(ByVal f As Form)
+        f.BeginInvoke(New MethodInvoker(Sub()
+                                            f.SendToBack()
+                                            f.BringToFront()
+                                        End Sub))
+    End Sub
+
     Sub Main()
         Dim c As New Cl1()
         c.SQLSet()

@@ -687,6 +687,8 @@ L0:
         passWd = sr.ReadLine()
         dataSource = sr.ReadLine()
         sr.Close()
+        On Error GoTo L0
+        passWd = Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(passWd), Nothing, DataProtectionScope.CurrentUser))
         If loginFlg = 1 Then
             oleCn.Close()
             loginFlg = 0
@@ -726,7 +728,7 @@ L0:
         Dim sw As New StreamWriter(fs)
         sw.BaseStream.Seek(0, SeekOrigin.Begin)
         sw.WriteLine(UserName)
-        sw.WriteLine(Password)
+        sw.WriteLine(Convert.ToBase64String(ProtectedData.Protect(Encoding.UTF8.GetBytes(Password), Nothing, DataProtectionScope.CurrentUser)))
         sw.WriteLine(CnString)
         sw.Flush()
         sw.Close()

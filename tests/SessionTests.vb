@@ -78,7 +78,9 @@ Public Class SessionTests
                    MainWindow.MenuItem14.PerformClick()
                    Assert.Contains("存在します", a.Texts(1))
                End Using
-               Assert.Equal({User, Pass, Source}, File.ReadAllLines(LoginFile))
+               Dim lines() As String = File.ReadAllLines(LoginFile)
+               Assert.Equal({User, Source}, {lines(0), lines(2)})
+               Assert.DoesNotContain(Pass, lines(1))
 
                oleCn.Close()
                loginFlg = 0

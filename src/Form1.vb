@@ -243,6 +243,8 @@ Public Class Form1
         child.Top = 0
         Exit Sub
 L0:
+        If Not oleReader Is Nothing Then oleReader.Close()
+        If Not oleCmd Is Nothing Then oleCmd.Dispose()
         MsgBox(Err.Number & ":" & Err.Description)
     End Sub
     '*********
@@ -661,6 +663,12 @@ L0:
         e.Graphics.DrawString("by Ichiro Sample", fo2, sb4, 860, 800)
         e.Graphics.DrawString("ver 2006092500", fo2, sb4, 860, 840)
         e.Graphics.DrawString(str, fo3, sb5, 20, 900)
+        sb2.Dispose()
+        sb4.Dispose()
+        sb5.Dispose()
+        fo.Dispose()
+        fo2.Dispose()
+        fo3.Dispose()
 
     End Sub
 

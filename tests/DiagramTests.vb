@@ -19,7 +19,7 @@ Public Class DiagramTests
     End Sub
 
     <Fact>
-    Public Sub J7_ReadsEveryIndexedTableAndIndexIntoTheOverallDiagram()
+    Public Sub ReadsEveryIndexedTableAndIndexIntoTheOverallDiagram()
         Ui(Sub()
                ReadDictionary()
                Assert.Equal({"t1", "t2", "t4"}, tabName.Take(tCount))
@@ -34,7 +34,7 @@ Public Class DiagramTests
     End Sub
 
     <Fact>
-    Public Sub J8_ClickOnATableOpensItsDiagramJoiningEachIndexToItsColumns()
+    Public Sub ClickOnATableOpensItsDiagramJoiningEachIndexToItsColumns()
         Ui(Sub()
                ReadDictionary()
                MainWindow.MenuItem9.PerformClick()
@@ -50,7 +50,7 @@ Public Class DiagramTests
     End Sub
 
     <Fact>
-    Public Sub J9_HistoryStepsBackForwardResetsAndClears()
+    Public Sub HistoryStepsBackForwardResetsAndClears()
         Ui(Sub()
                ReadDictionary()
                MainWindow.MenuItem9.PerformClick()

@@ -4,7 +4,7 @@ Public Class SessionTests
     Private ReadOnly LoginFile As String = Path.Combine(Directory.GetCurrentDirectory(), "login.dat")
 
     <Fact>
-    Public Sub J2_DialogLogsInAndAsksFirstWhenLoggedIn()
+    Public Sub DialogLogsInAndAsksFirstWhenLoggedIn()
         Ui(Sub()
                Using a As Answers = LogIn(Pass)
                    Assert.Equal({"   オラクルにユーザ " & User & " でログインしました。  "}, a.Texts)
@@ -37,7 +37,7 @@ Public Class SessionTests
     End Sub
 
     <Fact>
-    Public Sub J3_LogOutAsksThenSaysWhenNotLoggedIn()
+    Public Sub LogOutAsksThenSaysWhenNotLoggedIn()
         Ui(Sub()
                LogIn(Pass).Dispose()
                Using a As New Answers(DialogResult.Cancel, DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.OK)
@@ -55,7 +55,7 @@ Public Class SessionTests
     End Sub
 
     <Fact>
-    Public Sub J4_SessionStateNamesUserAndDataSource()
+    Public Sub SessionStateNamesUserAndDataSource()
         Ui(Sub()
                LogIn(Pass).Dispose()
                Using a As New Answers()
@@ -69,7 +69,7 @@ Public Class SessionTests
     End Sub
 
     <Fact>
-    Public Sub J5_J6_LoginFileIsWrittenAndLogsIn()
+    Public Sub LoginFileIsWrittenAndLogsIn()
         Ui(Sub()
                File.Delete(LoginFile)
                LogIn(Pass).Dispose()
@@ -117,7 +117,7 @@ Public Class SessionTests
     End Sub
 
     <Fact>
-    Public Sub J10_ExitAnsweredNoKeepsTheProgramOpen()
+    Public Sub ExitAnsweredNoKeepsTheProgramOpen()
         Ui(Sub()
                Using a As New Answers(DialogResult.No, DialogResult.No)
                    MainWindow.MenuItem1.PerformClick()

@@ -2,7 +2,7 @@
 
 Public Class StartTests
     <Fact>
-    Public Sub J1_StartFillsSqlAndOpensMainWindowWithItsChildren()
+    Public Sub StartFillsSqlAndOpensMainWindowWithItsChildren()
         Ui(Sub()
                Dim f As Form1 = IndexViewer.My.MyProject.Forms.Form1 'as the other forms reach it
                Assert.StartsWith("SELECT DISTINCT TABLE_NAME", SQL(1))

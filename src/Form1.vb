@@ -22,11 +22,11 @@ Public Class Form1
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         'インスタンス化
         Dim f4 As Form4 = New Form4()
-        Dim ans As Integer
+        Dim ans As MsgBoxResult
         If loginFlg = 1 Then
-            ans = MsgBox("  現在　ユーザ名 : " & UserName & " でログインしています。ログインをし直しますか？", 1, "警告")
-            If ans = 2 Then
-                MsgBox("  オラクルへのログインのし直しは中止されました。 ", 0, "情報")
+            ans = MsgBox("  現在　ユーザ名 : " & UserName & " でログインしています。ログインをし直しますか？", MsgBoxStyle.OkCancel, "警告")
+            If ans = MsgBoxResult.Cancel Then
+                MsgBox("  オラクルへのログインのし直しは中止されました。 ", MsgBoxStyle.OkOnly, "情報")
                 Exit Sub
             End If
         End If
@@ -44,24 +44,24 @@ Public Class Form1
     Public Sub LogoutFromOracle()
         Dim ans As MsgBoxResult
         If loginFlg = 0 Then
-            MsgBox("  現在Oracleにはログインしていません。 ", 0, "通知")
+            MsgBox("  現在Oracleにはログインしていません。 ", MsgBoxStyle.OkOnly, "通知")
 
         ElseIf loginFlg = 1 Then
-            ans = MsgBox("    ユーザ名 : " & UserName & " でオラクルからログアウトします。よろしいですか？", 1, "警告")
-            If ans = 2 Then
-                MsgBox("  オラクルからログアウトする処理はキャンセルされました。 ", 0, "通知")
+            ans = MsgBox("    ユーザ名 : " & UserName & " でオラクルからログアウトします。よろしいですか？", MsgBoxStyle.OkCancel, "警告")
+            If ans = MsgBoxResult.Cancel Then
+                MsgBox("  オラクルからログアウトする処理はキャンセルされました。 ", MsgBoxStyle.OkOnly, "通知")
             Else
                 oleCn.Close()
-                MsgBox("  ユーザ名 : " & UserName & " のOracleからログアウトしました。  ", 0, "ログアウト通知")
+                MsgBox("  ユーザ名 : " & UserName & " のOracleからログアウトしました。  ", MsgBoxStyle.OkOnly, "ログアウト通知")
                 loginFlg = 0
             End If
         End If
     End Sub
     Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
         If loginFlg = 0 Then
-            MsgBox("  現在あなたは Oracleには ログインしていません。 ", 0, "ログイン状況")
+            MsgBox("  現在あなたは Oracleには ログインしていません。 ", MsgBoxStyle.OkOnly, "ログイン状況")
         ElseIf loginFlg = 1 Then
-            MsgBox("   現在 ユーザ名 : " & UserName & " ,  接続文字列 : " & CnString & " でオラクルにログインしています。  ", 0, "ログイン情報")
+            MsgBox("   現在 ユーザ名 : " & UserName & " ,  接続文字列 : " & CnString & " でオラクルにログインしています。  ", MsgBoxStyle.OkOnly, "ログイン情報")
 
         End If
     End Sub
@@ -87,7 +87,7 @@ Public Class Form1
 
         If loginFlg = 0 Then
             HScrollBar1.Visible = False
-            MsgBox(" オラクルにログインしていません ", 16)
+            MsgBox(" オラクルにログインしていません ", MsgBoxStyle.Critical)
             Exit Sub
         End If
 
@@ -103,7 +103,7 @@ Public Class Form1
         oleCmd.Dispose()
         If tCount = 0 Then
             HScrollBar1.Visible = False
-            MsgBox(" ユーザ" & UserName & " は索引のあるを所有していません。別の索引を所有するユーザでログインして下さい。", 16, "　警告")
+            MsgBox(" ユーザ" & UserName & " は索引のあるを所有していません。別の索引を所有するユーザでログインして下さい。", MsgBoxStyle.Critical, "　警告")
             Exit Sub
         End If
 
@@ -265,9 +265,9 @@ L0:
     End Sub
 
     Private Sub MenuItem1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
-        Dim ans As Integer
-        ans = MsgBox(" このプログラムを終了します。よろしいですか？", 4, "プログラム終了")
-        If ans = 7 Then Exit Sub
+        Dim ans As MsgBoxResult
+        ans = MsgBox(" このプログラムを終了します。よろしいですか？", MsgBoxStyle.YesNo, "プログラム終了")
+        If ans = MsgBoxResult.No Then Exit Sub
         If loginFlg = 1 Then oleCn.Close()
         End
 
@@ -636,9 +636,9 @@ L0:
         GetMaxHist = 0
     End Function
     Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim ans As Integer
-        ans = MsgBox("　プログラムを終了します。よろしいですか？　", 4, "警告")
-        If ans = 7 Then
+        Dim ans As MsgBoxResult
+        ans = MsgBox("　プログラムを終了します。よろしいですか？　", MsgBoxStyle.YesNo, "警告")
+        If ans = MsgBoxResult.No Then
             e.Cancel = True
             Exit Sub
         End If
@@ -686,7 +686,7 @@ L0:
         Dim curDir As String = Directory.GetCurrentDirectory()
         Dim loginFile As String = curDir & "\login.dat"
         If Not File.Exists(loginFile) Then
-            MsgBox("　ログイン用のファイルが存在しません   　", 16, "警告")
+            MsgBox("　ログイン用のファイルが存在しません   　", MsgBoxStyle.Critical, "警告")
             Exit Sub
         End If
         Dim passWd As String
@@ -706,7 +706,7 @@ L0:
         oleCn.Open()
         On Error GoTo 0
         Panel1.Visible = False
-        MsgBox("   オラクルにユーザ " & userId & " でログインしました。  ", 0, "　ログイン")
+        MsgBox("   オラクルにユーザ " & userId & " でログインしました。  ", MsgBoxStyle.OkOnly, "　ログイン")
         UserName = userId
         Password = passWd
         CnString = dataSource
@@ -722,12 +722,12 @@ L0:
     Private Sub MenuItem14_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem14.Click
         Dim curDir As String = Directory.GetCurrentDirectory()
         If loginFlg = 0 Then
-            MsgBox("  オラクルにログインしていないのでファイルを作成できません  ", 16, " 警告")
+            MsgBox("  オラクルにログインしていないのでファイルを作成できません  ", MsgBoxStyle.Critical, " 警告")
             Exit Sub
         End If
         Dim loginFile As String = curDir & "\login.dat"
         If File.Exists(loginFile) Then
-            If MsgBox("　現在ログインファイルが存在します。書き換えますか？　　", 1, "警告") = MsgBoxResult.Cancel Then
+            If MsgBox("　現在ログインファイルが存在します。書き換えますか？　　", MsgBoxStyle.OkCancel, "警告") = MsgBoxResult.Cancel Then
                 Exit Sub
             End If
             File.Delete(loginFile)
@@ -741,7 +741,7 @@ L0:
         sw.Flush()
         sw.Close()
         fs.Close()
-        MsgBox("  ログインファイルを作成しました。", 0, "　ログインファイル")
+        MsgBox("  ログインファイルを作成しました。", MsgBoxStyle.OkOnly, "　ログインファイル")
     End Sub
 
     Private Sub MenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -10,7 +10,7 @@ Public Class Form4
 		On Error GoTo L0
 		oleCn.Open()
 		On Error GoTo 0
-		MsgBox("   オラクルにユーザ " & TextBox1.Text & " でログインしました。  ", 0, "　ログイン")
+		MsgBox("   オラクルにユーザ " & TextBox1.Text & " でログインしました。  ", MsgBoxStyle.OkOnly, "　ログイン")
 		UserName = TextBox1.Text
 		Password = TextBox2.Text
 		CnString = TextBox3.Text

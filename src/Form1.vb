@@ -148,19 +148,19 @@ Public Class Form1
         For i = 0 To cCount
             indPkFlg(i) = 0
         Next
-        Dim tName As String
         Dim indexName As String
+        Dim tName As String
         TableNo = 0
         i = 0
-        indexName = ""
         tName = ""
+        indexName = ""
         While oleReader.Read
             tablen = oleReader.GetValue(0)
             IndxName = oleReader.GetValue(1)
             IndxType = oleReader.GetValue(2)
             UniqueStr = oleReader.GetValue(3)
             TabSpaceStr = oleReader.GetValue(4)
-            If indexName = "" And tName = "" Then
+            If tName = "" And indexName = "" Then
                 'スタート時
                 tabName(TableNo) = tablen
                 indStart(TableNo) = i
@@ -171,13 +171,13 @@ Public Class Form1
                 indCol(i) = 1
                 i = i + 1
                 indCount(TableNo) = 1
-                indexName = tablen
-                tName = IndxName
-            ElseIf tablen = indexName And IndxName = tName Then
+                tName = tablen
+                indexName = IndxName
+            ElseIf tablen = tName And IndxName = indexName Then
                 'テーブル一致、索引一致
                 TableNo = TableNo
                 indCol(i - 1) = indCol(i - 1) + 1
-            ElseIf tablen = indexName And IndxName <> tName Then
+            ElseIf tablen = tName And IndxName <> indexName Then
                 'テーブル一致、索引不一致
                 indName(i) = IndxName
                 indType(i) = IndxType
@@ -186,8 +186,8 @@ Public Class Form1
                 indCol(i) = 1
                 i = i + 1
                 indCount(TableNo) = indCount(TableNo) + 1
-                tName = IndxName
-            ElseIf tablen <> indexName Then
+                indexName = IndxName
+            ElseIf tablen <> tName Then
                 'テーブル不一致
                 indEnd(TableNo) = i - 1
                 TableNo = TableNo + 1
@@ -200,8 +200,8 @@ Public Class Form1
                 indCol(i) = 1
                 i = i + 1
                 indCount(TableNo) = 1
-                indexName = tablen
-                tName = IndxName
+                tName = tablen
+                indexName = IndxName
             End If
             scValue = 25 * TableNo / tCount
             HScrollBar1.Value = scValue
@@ -297,7 +297,7 @@ L0:
 
     End Sub
     Public Sub ReadIndexSize()
-        Dim IndxType As Integer
+        Dim IndxSize As Integer
         Dim IndxName As String
         oleCmd = New System.Data.OleDb.OleDbCommand(SQL(13), oleCn)
 
@@ -307,10 +307,10 @@ L0:
         Dim scValue As Integer
         While oleReader.Read()
             IndxName = oleReader.GetValue(0)
-            IndxType = oleReader.GetValue(1)
+            IndxSize = oleReader.GetValue(1)
             indexNo = GetIndexNo(IndxName)
             If indexNo <> -1 Then
-                indexSize(indexNo) = IndxType
+                indexSize(indexNo) = IndxSize
             End If
 
             TCount2 = TCount2 + 1
@@ -355,8 +355,8 @@ L0:
         Dim xSpace As Integer = 64
         Dim ySpace As Integer = 30
         Dim ySpace2 As Integer = 60
-        Dim indCount2, columnCount, Top As Integer, Left As Integer
-        Dim tableCount, columnCount1, indCount1, xlen As Integer
+        Dim indCount2, rowNo, Top As Integer, tableNo As Integer
+        Dim tableCount, rowWidth, columnNo, xlen As Integer
         Dim WidthF, WidthF3, indNum, indexNo1, j, k As Integer
 
         WidthF2 = 0
@@ -385,46 +385,46 @@ L0:
         Dim tCount4 As Integer
 
         tCount4 = CInt(Math.Sqrt(tCount))
-        Left = 0
+        tableNo = 0
         Top = 0
-        For columnCount = 0 To tCount4
+        For rowNo = 0 To tCount4
             'まず横の長さを決定
             indCount2 = 0 '縦方向索引数（最大）
-            columnCount1 = 0
-            For indCount1 = 0 To tCount4 - 1
-                If Left >= tCount Then Exit For
+            rowWidth = 0
+            For columnNo = 0 To tCount4 - 1
+                If tableNo >= tCount Then Exit For
                 'テーブル名による長さ
-                tLeng = indCount(Left) * 20
+                tLeng = indCount(tableNo) * 20
                 ldm = 3
                 ldm2 = 14 * ldm
-                xlen = chLeng(Left) * xSpace / 10 '文字数
+                xlen = chLeng(tableNo) * xSpace / 10 '文字数
                 WidthF = xlen
                 If WidthF < 100 Then WidthF = 100
-                iTop(Left) = Top + ySpace2
-                iLeft(Left) = columnCount1 + ySpace
-                iWid(Left) = WidthF
-                iHei(Left) = ldm2
-                indNum = indEnd(Left) - indStart(Left) + 1
-                indexNo1 = indStart(Left)
+                iTop(tableNo) = Top + ySpace2
+                iLeft(tableNo) = rowWidth + ySpace
+                iWid(tableNo) = WidthF
+                iHei(tableNo) = ldm2
+                indNum = indEnd(tableNo) - indStart(tableNo) + 1
+                indexNo1 = indStart(tableNo)
                 For k = 0 To indNum - 1
                     j = indexNo1 + k
                     xlen = GetLength(indName(j))
                     'インデックス番号
                     xlen = xlen + GetSpaceNo(k + 1) + GetSpaceNo(indCol(j))
                     WidthF3 = xlen * xSpace / 10 '文字数
-                    indLeft(j) = iLeft(Left) + 40
-                    indTop(j) = iTop(Left) + iHei(Left) + 12 + k * 22
+                    indLeft(j) = iLeft(tableNo) + 40
+                    indTop(j) = iTop(tableNo) + iHei(tableNo) + 12 + k * 22
                     indHei(j) = 14
                     indWid(j) = WidthF3
                     If WidthF < WidthF3 + 40 Then WidthF = WidthF3 + 40
                 Next
                 If indCount2 < ldm2 + tLeng Then indCount2 = ldm2 + tLeng
-                Left = Left + 1
-                columnCount1 = columnCount1 + WidthF + ySpace2
-            Next indCount1
-            If WidthF2 < columnCount1 Then WidthF2 = columnCount1
+                tableNo = tableNo + 1
+                rowWidth = rowWidth + WidthF + ySpace2
+            Next columnNo
+            If WidthF2 < rowWidth Then WidthF2 = rowWidth
             Top = Top + indCount2 + 50
-        Next columnCount
+        Next rowNo
         WidthF2 = WidthF2 + 50
         HeiF2 = Top + 80
         indLeft(0) = indLeft(0)
@@ -433,11 +433,11 @@ L0:
         '文字列の長さ（半角＝１、全角＝２）を得る
         'DataStr : 文字列
         Dim chStr As String
-        Dim chLeng, Leng, rb As Integer
+        Dim chPos, Leng, rb As Integer
         rb = DataStr.Length
         Leng = 0
-        For chLeng = 0 To rb - 1
-            chStr = DataStr.Substring(chLeng, 1)
+        For chPos = 0 To rb - 1
+            chStr = DataStr.Substring(chPos, 1)
             Dim c As Integer = Asc(chStr)
             If c > 0 Then
                 Leng = Leng + 1

@@ -175,7 +175,6 @@ Public Class Form1
                 indexName = IndxName
             ElseIf tablen = tName And IndxName = indexName Then
                 'テーブル一致、索引一致
-                TableNo = TableNo
                 indCol(i - 1) = indCol(i - 1) + 1
             ElseIf tablen = tName And IndxName <> indexName Then
                 'テーブル一致、索引不一致
@@ -211,8 +210,6 @@ Public Class Form1
         oleReader.Close()
         oleCmd.Dispose()
         indexCount1 = i
-        oleReader.Close()
-        oleCmd.Dispose()
         SetData1()
 
         ReadColumn()
@@ -381,7 +378,6 @@ L0:
             If tLeng < ldm2 Then tLeng = ldm2
             chLeng(tableCount) = tLeng
         Next tableCount
-        chLeng(0) = chLeng(0)
         Dim tCount4 As Integer
 
         tCount4 = CInt(Math.Sqrt(tCount))
@@ -427,7 +423,6 @@ L0:
         Next rowNo
         WidthF2 = WidthF2 + 50
         HeiF2 = Top + 80
-        indLeft(0) = indLeft(0)
     End Sub
     Public Function GetLength(ByVal DataStr As String) As Integer
         '文字列の長さ（半角＝１、全角＝２）を得る
@@ -615,13 +610,11 @@ L0:
             If Stack(i) = "" Then Exit For
             stackDisp = stackDisp & " <- " & Stack(i)
         Next
-        Dim StackDisp2 As String
-        StackDisp2 = stackDisp
         j = InStr(stackDisp, "[")
         If j > 120 Then
-            StackDisp2 = "... " & Mid(StackDisp2, j - 120)
+            stackDisp = "... " & Mid(stackDisp, j - 120)
         End If
-        StackData = StackDisp2
+        StackData = stackDisp
 
     End Function
 
